@@ -69,7 +69,7 @@ Public Class Form1
         MsgBox("Scheduled tasks have been finihsed now. Click on OK to get results.")
     End Sub
 
-    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
 
         If (Me.Worker_for_Cleaning_Process.CancellationPending = True) Then
             Clean_Process.StatusOfCancel = True
