@@ -1,28 +1,12 @@
 Imports Microsoft.Win32
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class CleanProcessTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "RepairProcessTests_" & Guid.NewGuid().ToString("N"))
+    Inherits InTempFolder
 
     Public Sub New()
-        Directory.CreateDirectory(Folder)
-        Clean_Process.cleansched_file_fullname = Path.Combine(Folder, "cleansched.txt")
         Clean_Process.StatusOfCancel = False
         Database.main()
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(Folder, True)
-    End Sub
-
-    Private Function MakeFile(name As String) As String
-        Dim fullname As String = Path.Combine(Folder, name)
-        File.WriteAllText(fullname, name)
-        Return fullname
-    End Function
 
     Private Function ResultRows() As String()
         Return Database.local_dataset.Tables(Database.Table_cleansched_result_table_name).Rows.Cast(Of DataRow)() _

@@ -2,19 +2,7 @@ Imports System.Collections.Concurrent
 Imports System.Threading
 
 Public Class Form1Tests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "RepairProcessTests_" & Guid.NewGuid().ToString("N"))
-
-    Public Sub New()
-        Directory.CreateDirectory(Folder)
-        Clean_Process.cleansched_file_fullname = Path.Combine(Folder, "cleansched.txt")
-        Reports.Report_file_path = Folder & Path.DirectorySeparatorChar
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(Folder, True)
-    End Sub
+    Inherits InTempFolder
 
     Private Function LogLines() As String()
         Return File.ReadAllLines(Path.Combine(Folder, "Scheduled_Repair_Logs_" & Reports.date_n_time & ".txt"))
@@ -55,8 +43,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Start_runs_the_schedule_and_ends_with_the_results_list_and_log()
-        Dim fileA As String = Path.Combine(Folder, "a.txt")
-        File.WriteAllText(fileA, "a")
+        Dim fileA As String = MakeFile("a.txt")
         Dim folderB As String = Directory.CreateDirectory(Path.Combine(Folder, "b")).FullName
         File.WriteAllLines(Clean_Process.cleansched_file_fullname, {"file ->> " & fileA, "folder ->> " & folderB})
         Dim listed As New List(Of String)
