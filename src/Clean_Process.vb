@@ -290,6 +290,8 @@ Module Clean_Process
             End If
         Catch ex As Exception
 
+        Finally
+            If objSubKey IsNot Nothing Then objSubKey.Close()
         End Try
 
     End Sub
