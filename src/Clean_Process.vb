@@ -207,8 +207,8 @@ Module Clean_Process
                         ' Expected line format is "type ->> path", for example "file ->>
                         ' C:\a.txt". Only an exact, case-sensitive "file" or "folder" before the
                         ' separator is used, and other lines are skipped.
-                        type_str = LeftOf(Convert.ToString(line), " ->> ")
-                        path_str = RightOf(Convert.ToString(line), " ->> ")
+                        type_str = LeftOf(line, " ->> ")
+                        path_str = RightOf(line, " ->> ")
 
                         If type_str = "file" Then
                             temp_file_list.Add(path_str)

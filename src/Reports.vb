@@ -25,7 +25,7 @@ Module Reports
             Write_text_to_a_file("* * * * * * * * * * * * * * * * * * * * * * * * * * * * * * ", Scheduled_Repair_Logs_file_fullname)
             Write_text_to_a_file("", Scheduled_Repair_Logs_file_fullname)
             Write_text_to_a_file("Time: " & (date_n_time), Scheduled_Repair_Logs_file_fullname)
-            Write_text_to_a_file("Account Name: " & (Environment.UserName.ToString), Scheduled_Repair_Logs_file_fullname)
+            Write_text_to_a_file("Account Name: " & Environment.UserName, Scheduled_Repair_Logs_file_fullname)
             Dim RepairStatust As String = Nothing
             If (Clean_Process.StatusOfCancel = True) Then
                 RepairStatust = "Cancelled by User"
@@ -55,7 +55,7 @@ Module Reports
                     ' The trailing vbNewLine plus the one added by Write_text_to_a_file leaves a
                     ' blank line after each entry.
                     text_towrite = (Form1.ListView_Cleaning_Report.Items(i).SubItems(0).Text & " ->> " & Form1.ListView_Cleaning_Report.Items(i).SubItems(1).Text & " ->> " & Form1.ListView_Cleaning_Report.Items(i).SubItems(2).Text & vbNewLine)
-                    Write_text_to_a_file(text_towrite.ToString, Scheduled_Repair_Logs_file_fullname)
+                    Write_text_to_a_file(text_towrite, Scheduled_Repair_Logs_file_fullname)
                 Next
             End If
 
