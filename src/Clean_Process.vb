@@ -235,7 +235,6 @@ Module Clean_Process
         p_Current_Status = "Removing cleaning process"
 
         Dim base_path As String
-        Dim current_path As String
         Dim objKey As RegistryKey = Nothing
         Dim objSubKey As RegistryKey
 
@@ -245,7 +244,6 @@ Module Clean_Process
 
 
         Try
-            basekey = String.Empty
             ' Splits at the first backslash, so "HKEY_CURRENT_USER\Software\X" gives hive
             ' "HKEY_CURRENT_USER" and subkey "Software\X". Only full hive names are matched.
             basekey = LeftOf(FullPath, "\")

@@ -72,14 +72,12 @@ Module Reports
 
     Public Sub Write_text_to_a_file(ByVal Text_to_write As String, ByVal Filename_Withpath As String)
         Try
-            Dim text_to_write_new As String = Text_to_write & vbNewLine
             ' Append mode opens the file once per line, and writing again under the same name adds
             ' to the file.
-            My.Computer.FileSystem.WriteAllText(Filename_Withpath, text_to_write_new, True)
+            My.Computer.FileSystem.WriteAllText(Filename_Withpath, Text_to_write & vbNewLine, True)
 
         Catch ex As Exception
         End Try
-        Text_to_write = Nothing
     End Sub
 
 End Module
